@@ -13,22 +13,18 @@ Module File
         Dim mode As FileAccessPermissions = info.FileAccessPermissions
         Dim oFS As New FileSecurity()
 
-        If info.OwnerUserId = 0 Then
-            oFS.SetOwner(New SecurityIdentifier(WellKnownSidType.BuiltinAdministratorsSid, Nothing))
-        Else
-            oFS.SetOwner(New SecurityIdentifier(WellKnownSidType.BuiltinUsersSid, Nothing))
-        End If
-        AddRule(oFS, WellKnownSidType.CreatorOwnerSid, mode And FileAccessPermissions.UserReadWriteExecute, 6)
-        AddRule(oFS, WellKnownSidType.CreatorGroupSid, mode And FileAccessPermissions.GroupReadWriteExecute, 3)
-        AddRule(oFS, WellKnownSidType.WorldSid, mode And FileAccessPermissions.OtherReadWriteExecute, 0)
+        oFS.SetOwner(New SecurityIdentifier(If(info.OwnerUserId = 0, WellKnownSidType.BuiltinAdministratorsSid, WellKnownSidType.BuiltinUsersSid), Nothing))
+        AddRule(oFS, WellKnownSidType.CreatorOwnerSid, mode, 6)
+        AddRule(oFS, WellKnownSidType.CreatorGroupSid, mode, 3)
+        AddRule(oFS, WellKnownSidType.WorldSid, mode, 0)
         Return oFS
     End Function
 
     ' Adds one Allow rule for a Unix class whose rwx bits stand shift places up in the mode.
-    Private Sub AddRule(ByVal oFS As FileSecurity, ByVal account As WellKnownSidType, ByVal bits As Integer, ByVal shift As Integer)
+    Private Sub AddRule(ByVal oFS As FileSecurity, ByVal account As WellKnownSidType, ByVal mode As Integer, ByVal shift As Integer)
         Dim rights As FileSystemRights = 0
+        Dim bits As Integer = (mode >> shift) And 7
 
-        bits = bits >> shift
         If (bits And 4) <> 0 Then rights = rights Or FileSystemRights.Read
         If (bits And 2) <> 0 Then rights = rights Or FileSystemRights.Write
         If (bits And 1) <> 0 Then rights = rights Or FileSystemRights.ExecuteFile
