@@ -18,8 +18,7 @@ Public Class Form1
         ' Removes from the last index down so removing an item never shifts the ones still to be
         ' visited.
         For i = ListView1.Items.Count - 1 To 0 Step -1 ' empty the ListView
-            OneItem = ListView1.Items(i)
-            ListView1.Items.Remove(OneItem)
+            ListView1.Items.RemoveAt(i)
         Next
         oFS = File.GetAccessControl(sPath) ' open Access Control for folder
         owner = DirectCast(oFS.GetOwner(GetType(NTAccount)), NTAccount)  ' get Owner... for files must read Attributs
